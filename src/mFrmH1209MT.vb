@@ -137,7 +137,7 @@ Public Class mFrmH1209MT
         '------------------------------------------------
         If Not gobjCommDB.pfc共通開始(Nothing) Then
             MsgBox("プログラム開始できませんでした。強制終了いたします。")
-            Exit Sub
+            End
         End If
 
 
@@ -146,7 +146,7 @@ Public Class mFrmH1209MT
         '------------------------------------------------
         If Not gobjCommDB.pfcDBOpen() Then
             MsgBox("データベースに接続できませんでした。強制終了いたします。")
-            Exit Sub
+            End
         End If
 
 
@@ -841,6 +841,7 @@ Public Class mFrmH1209MT
                 .mbln選択 = True
 
                 .ShowDialog()
+                Me.ActiveControl.Focus()
                 FrmMaker_Out = Nothing
                 .mbln選択 = False
                 If .mblnOutFlag = True Then
@@ -880,6 +881,7 @@ Public Class mFrmH1209MT
                 End If
 
                 .ShowDialog()
+                Me.ActiveControl.Focus()
 
                 If .mblnOutFlag = True Then
                     Select Case .mintInMaster
