@@ -60,12 +60,17 @@ Module modH1209MT
 
     <STAThread()>
     Public Sub Main()
+        Call subObject作成()
+        Application.Run(New mFrmH1209MT)
+    End Sub
+
+    '画面が使う共通オブジェクトを作る
+    Public Sub subObject作成()
         gobjCommDB = New clsCommDB
         gobjTanto = New clsTANTO
         gobjMaker = New clsMAKER
         gFrmMs_Get = New FrmMs_Get
         gobjPassWord = New FrmPassWord
-        Application.Run(New mFrmH1209MT)
     End Sub
 
 End Module

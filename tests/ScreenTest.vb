@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Opens mFrmH1209MT with the objects that Sub Main creates, presses its keys as KeyDown does, and
+''' Opens mFrmH1209MT with the objects that Sub Main creates (subObject作成), presses its keys as KeyDown does, and
 ''' answers each modal dialog (message box, list, password, settings) from mqueAnswer (else OK).
 ''' </summary>
 Public MustInherit Class ScreenTest
@@ -15,11 +15,7 @@ Public MustInherit Class ScreenTest
     Private WithEvents tmrDialog As Timer
 
     Protected Sub subStart()
-        gobjCommDB = New clsCommDB
-        gobjTanto = New clsTANTO
-        gobjMaker = New clsMAKER
-        gFrmMs_Get = New FrmMs_Get
-        gobjPassWord = New FrmPassWord
+        subObject作成()
         tmrDialog = New Timer With {.Interval = 100}
         tmrDialog.Start()
         frm = New mFrmH1209MT
