@@ -78,11 +78,9 @@ Public Class FrmMs_Get
     Protected Sub sub一覧()
         Dim str列(,) As String = fnc列()
         lvw一覧.Clear()
-        For i As Integer = 0 To str列.GetUpperBound(0)
-            lvw一覧.Columns.Add(str列(i, 1), 120)
-        Next
         Dim strSQL As String = "SELECT cd"
         For i As Integer = 0 To str列.GetUpperBound(0)
+            lvw一覧.Columns.Add(str列(i, 1), 120)
             strSQL &= ", " & str列(i, 0)
         Next
         strSQL &= If(mintInMaster = 14, " FROM tanto", " FROM maker") & " WHERE kaisya = @kaisya"
