@@ -895,6 +895,7 @@ Public Class mFrmH1209MT
                         Case 14 '担当者
 
                             CntHP.mcntHP_NAME(8) = .mlngOutCD.ToString
+                            mblnChk_Cancel = False
                             Call subTANTO_Get(True)
 
                             'Tabキー押下
@@ -1385,9 +1386,7 @@ Sec_sub実行処理:
             .mstrPGMID = gstrPGMID
         End With
 
-        Call gobjMaker.fncメーカ_変更()
-
-        Return True
+        fnc変更処理 = gobjMaker.fncメーカ_変更()
     End Function
 
     Private Function fnc削除処理() As Boolean
@@ -1403,9 +1402,7 @@ Sec_sub実行処理:
         End With
 
         'マスター　更新処理
-        Call gobjMaker.fncメーカ_削除()
-
-        Return True
+        fnc削除処理 = gobjMaker.fncメーカ_削除()
 
     End Function
 
@@ -1425,10 +1422,10 @@ Sec_sub実行処理:
             End If
 
         End With
-        Dim sw As New StreamReader(mstrXml画面定義_File, Shift_JIS)
+        Dim sw As StreamReader = Nothing
 
         Try
-
+            sw = New StreamReader(mstrXml画面定義_File, Shift_JIS)
             mXml画面定義 = serializer.Deserialize(sw)
             sw.Close()
 
@@ -1439,7 +1436,7 @@ Sec_sub実行処理:
                 MsgBox(gobjCommDB.mstrMsg_1)
             End If
 
-            sw.Close()
+            sw?.Close()
             Exit Sub
         End Try
 

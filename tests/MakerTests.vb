@@ -26,6 +26,11 @@ Public Class MakerTests
         txt("txt漢字").Text = "新名称"
         subKey(12)
         Assert.Equal("新名称", fncSQL("SELECT nm FROM maker WHERE kaisya = 1 AND cd = @p0", 9002))
+        '他で削除されて更新できなければ失敗と出す
+        sub入力("txtメーカ", "9002")
+        subOtherDelete(9002)
+        subKey(12)
+        Assert.Equal({"H1209MT"}, mlstDialog)
     End Sub
 
     <Fact>
@@ -37,6 +42,12 @@ Public Class MakerTests
         Assert.Equal("削除", frm.lbl処理区分.Text)
         subKey(12)
         Assert.Equal(0L, fncSQL("SELECT count(*) FROM maker WHERE cd = @p0", 9003))
+        subMaker(9003, "消すメーカ")
+        sub入力("txtメーカ", "9003")
+        subKey(8)
+        subOtherDelete(9003)
+        subKey(12)
+        Assert.Equal({"H1209MT"}, mlstDialog)
     End Sub
 
     'F3 中止：画面を消して開始モードへ

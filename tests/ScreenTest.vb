@@ -82,6 +82,20 @@ Public MustInherit Class ScreenTest
         fncSQL("INSERT INTO maker (kaisya, cd, nm) VALUES (1, @p0, @p1)", intCD, strNM)
     End Sub
 
+    '他の端末が同じコードを削除し、0.5 秒後に確定する
+    Protected Sub subOtherDelete(ByVal intCD As Integer)
+        Dim cnn As New Npgsql.NpgsqlConnection(gobjCommDB.Xml初期設定.Xmlオラクル)
+        cnn.Open()
+        Dim tx As Npgsql.NpgsqlTransaction = cnn.BeginTransaction()
+        Dim cmd As New Npgsql.NpgsqlCommand("DELETE FROM maker WHERE kaisya = 1 AND cd = @cd", cnn, tx)
+        cmd.Parameters.AddWithValue("cd", intCD)
+        cmd.ExecuteNonQuery()
+        Threading.Tasks.Task.Delay(500).ContinueWith(Sub(t)
+                                                         tx.Commit()
+                                                         cnn.Dispose()
+                                                     End Sub)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If tmrDialog IsNot Nothing Then tmrDialog.Dispose()
         If frm IsNot Nothing AndAlso Not frm.IsDisposed Then frm.Close()

@@ -26,9 +26,17 @@ Public Class StartTests
         Assert.True(File.GetLastWriteTime(mstrIni) > datStart)
     End Sub
 
-    '設定ファイルやデータベースが無ければ開始できない
+    '設定ファイルやデータベースが無ければ開始できない。画面定義が無ければメッセージを出す
     <Fact>
     Public Sub Start_MissingSettingsOrDatabase_Refused()
+        Dim strDef As String = Path.Combine(Application.StartupPath, "INI", "H1209MT_ﾒｰｶﾏｽﾀﾒﾝﾃ.xml")
+        File.Move(strDef, strDef & ".bak")
+        Try
+            subStart()
+        Finally
+            File.Move(strDef & ".bak", strDef)
+        End Try
+        Assert.Equal({"H1209MT"}, mlstDialog)
         Dim objCommDB As New clsCommDB With {.mstrPATH = Application.StartupPath}
         Assert.False(objCommDB.pfc共通開始("無い.xml"))
         Assert.True(objCommDB.pfc共通開始(Nothing))
