@@ -245,16 +245,16 @@ Public Class mFrmH1209MT
         'フッター
         CntFP.mcntFPintF_FUNC(0) = True
         CntFP.mcntFPintF_FUNC(F終了) = True
-        CntFP.mcntFPstrL_NAME(1) = "F1"
-        CntFP.mcntFPstrB_NAME(1) = "終了"
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = Color.Black
+        CntFP.mcntFPstrL_NAME(F終了) = "F1"
+        CntFP.mcntFPstrB_NAME(F終了) = "終了"
+        CntFP.mcntFPcolBColor(F終了) = Color.LightCoral
+        CntFP.mcntFPcolFColor(F終了) = Color.Black
 
         CntFP.mcntFPintF_FUNC(F中止) = False
-        CntFP.mcntFPstrL_NAME(3) = "F3"
-        CntFP.mcntFPstrB_NAME(3) = "中止"
-        CntFP.mcntFPcolBColor(3) = Color.LightPink
-        CntFP.mcntFPcolFColor(3) = Color.Red
+        CntFP.mcntFPstrL_NAME(F中止) = "F3"
+        CntFP.mcntFPstrB_NAME(F中止) = "中止"
+        CntFP.mcntFPcolBColor(F中止) = Color.LightPink
+        CntFP.mcntFPcolFColor(F中止) = Color.Red
 
 
         '******************************************************************************
@@ -553,13 +553,13 @@ Public Class mFrmH1209MT
         txtOYACD.Text = " "
 
         ' Idle key set: 実行 stays off until a maker code has been accepted.
-        Fkey(1) = True
-        Fkey(3) = True
-        Fkey(5) = True
-        Fkey(6) = True
-        Fkey(7) = True
-        Fkey(8) = True
-        Fkey(9) = True
+        Fkey(F終了) = True
+        Fkey(F中止) = True
+        Fkey(Fフリー) = True
+        Fkey(F新規) = True
+        Fkey(F変更) = True
+        Fkey(F削除) = True
+        Fkey(F出力) = True
         Fkey(F検索) = True
         Fkey(F実行) = False
         Fkey(F担当) = True
@@ -570,7 +570,7 @@ Public Class mFrmH1209MT
         mblnChk_Cancel = False
         ' Modes 0-2 (フリー, 新規, 変更) from the settings become the starting mode after each reset.
         ' Higher values leave the current mode as it is.
-        If gintIniメンテMode < 3 Then
+        If gintIniメンテMode < 削除 Then
             mint処理区分 = gintIniメンテMode
             Call sub処理区分画面設定()
         End If
@@ -675,13 +675,13 @@ Public Class mFrmH1209MT
 
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
         '終了
-        If e = 1 Then
+        If e = F終了 Then
             '終了
             Call subResetErr()
             Me.Close()
 
             '中止
-        ElseIf e = 3 Then
+        ElseIf e = F中止 Then
             '中止
             Call subResetErr()
             Call sub画面初期化()
@@ -998,13 +998,13 @@ Sec_txtメーカ_LostFocus:
 
             ' While a record is being edited, only 中止, 変更, 削除 and 実行 are available. This stops a
             ' mode switch to 新規 or フリー part way through.
-            Fkey(1) = False
-            Fkey(3) = True
-            Fkey(5) = False
-            Fkey(6) = False
-            Fkey(7) = True
-            Fkey(8) = True
-            Fkey(9) = False
+            Fkey(F終了) = False
+            Fkey(F中止) = True
+            Fkey(Fフリー) = False
+            Fkey(F新規) = False
+            Fkey(F変更) = True
+            Fkey(F削除) = True
+            Fkey(F出力) = False
             Fkey(F検索) = False
             Fkey(F実行) = True
             Fkey(F担当) = False
@@ -1050,13 +1050,13 @@ Sec_txtメーカ_LostFocus:
             Call sub処理区分画面設定()
 
             ' For a new record, only 中止 and 実行 stay available.
-            Fkey(1) = False
-            Fkey(3) = True
-            Fkey(5) = False
-            Fkey(6) = False
-            Fkey(7) = False
-            Fkey(8) = False
-            Fkey(9) = False
+            Fkey(F終了) = False
+            Fkey(F中止) = True
+            Fkey(Fフリー) = False
+            Fkey(F新規) = False
+            Fkey(F変更) = False
+            Fkey(F削除) = False
+            Fkey(F出力) = False
             Fkey(F検索) = False
             Fkey(F実行) = True
             Fkey(F担当) = False
