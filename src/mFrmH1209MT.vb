@@ -360,8 +360,6 @@ Public Class mFrmH1209MT
         lblMemo1.Text = mudt項目Data(Array_Num).mstrMemo1
     End Sub
     Private Sub subTextBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim Index As Integer
-        Index = CType(sender, NnsTextBox.NnsTextBox).TabIndex
         ' Remembers the control taking focus as the target for later focus restores.
         mconCONTROL = Me.ActiveControl
     End Sub
@@ -1182,12 +1180,6 @@ Sec_txtメーカ_LostFocus:
 
     '漢 to 仮半角カタカナ変換
     Private Sub Txt漢字_NnsFurigana(ByVal strFurigana As String) Handles txt漢字.NnsFurigana
-        Dim i As Integer        '仮名バイト数
-        Dim Array_Num As Integer    '配列番号
-
-        Array_Num = 20
-        i = Array_Num
-
         '仮名ＯＫ
         If strFurigana <> Nothing Then
             ' The reading from kanji entry is added to the kana already typed, then trimmed to 20
@@ -1203,22 +1195,12 @@ Sec_txtメーカ_LostFocus:
     End Sub
 
     Private Sub txt仮名_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt仮名.LostFocus
-        Dim i As Integer        '仮名バイト数
-        Dim Array_Num As Integer    '配列番号
-
-        Array_Num = 20
-        i = Array_Num
-
         Call sub文字修正()
 
     End Sub
 
     Private Sub sub文字修正()
-        Dim i As Integer        '仮名バイト数
-        Dim Array_Num As Integer    '配列番号
-
-        Array_Num = 20
-        i = Array_Num
+        Dim i As Integer = 20       '仮名バイト数
 
         '全角カナ→半角カナ変換
         Me.txt仮名.Text = Mid(StrConv(txt仮名.Text, VbStrConv.Narrow), 1, i)
@@ -1227,7 +1209,7 @@ Sec_txtメーカ_LostFocus:
         ' the 20-character cut above can still exceed 20 bytes. Characters are dropped from the
         ' end until the text fits. For example, 12 full-width characters (24 bytes) are cut to 10
         ' (20 bytes).
-        While Encoding.GetEncoding("Shift_JIS").GetByteCount(Me.txt仮名.Text) > i
+        While Shift_JIS.GetByteCount(Me.txt仮名.Text) > i
             Me.txt仮名.Text = Mid(Me.txt仮名.Text, 1, Len(Me.txt仮名.Text) - 1)
         End While
 
