@@ -1117,10 +1117,10 @@ Sec_txtメーカ_LostFocus:
             gobjTanto.mintKAISYA = gintIni会社
             gobjTanto.mlngCD = long_TANTO
 
-            Dim intHantei_TANTO As Boolean
-            intHantei_TANTO = gobjTanto.fncTANTO_Check()
+            Dim blnHantei_TANTO As Boolean
+            blnHantei_TANTO = gobjTanto.fncTANTO_Check()
 
-            If intHantei_TANTO = True Then
+            If blnHantei_TANTO = True Then
                 If blnCheck = False Then
                     Call subTANTO_OK(long_TANTO)
                 Else
@@ -1436,22 +1436,22 @@ Sec_sub実行処理:
         getXmlメーカ = Split(mXml画面定義.Xmlメーカ, ",")
         Call sub各項目定義変換処理(getXmlメーカ, 2)
 
-        Dim XmlXml漢字() As String      '漢字
-        XmlXml漢字 = Split(mXml画面定義.Xml漢字, ",")
-        Call sub各項目定義変換処理(XmlXml漢字, 3)
+        Dim getXml漢字() As String      '漢字
+        getXml漢字 = Split(mXml画面定義.Xml漢字, ",")
+        Call sub各項目定義変換処理(getXml漢字, 3)
 
-        Dim XmlXml仮名() As String      '仮名
-        XmlXml仮名 = Split(mXml画面定義.Xml仮名, ",")
-        Call sub各項目定義変換処理(XmlXml仮名, 4)
+        Dim getXml仮名() As String      '仮名
+        getXml仮名 = Split(mXml画面定義.Xml仮名, ",")
+        Call sub各項目定義変換処理(getXml仮名, 4)
 
         ' The parent-code definition is optional. When it is empty, item 5 keeps mintLevel 0, so
         ' sub画面項目セット処理 keeps the parent-code label and box hidden.
         If mXml画面定義.Xml親CD = vbNullString Then
 
         Else
-            Dim XmlXml親CD() As String      '親CD
-            XmlXml親CD = Split(mXml画面定義.Xml親CD, ",")
-            Call sub各項目定義変換処理(XmlXml親CD, 5)
+            Dim getXml親CD() As String      '親CD
+            getXml親CD = Split(mXml画面定義.Xml親CD, ",")
+            Call sub各項目定義変換処理(getXml親CD, 5)
         End If
 
 
