@@ -52,7 +52,7 @@ Namespace FrmMAKER_Out
             Using sw As New StreamWriter(strFile, False, System.Text.Encoding.GetEncoding("Shift_JIS"))
                 sw.WriteLine(String.Join(",", From col As ColumnHeader In lvw一覧.Columns Select fncCSV(col.Text)))
                 For Each itm As ListViewItem In lvw一覧.Items
-                    sw.WriteLine(String.Join(",", From sub1 As ListViewItem.ListViewSubItem In itm.SubItems Select fncCSV(sub1.Text)))
+                    sw.WriteLine(String.Join(",", From itmSub As ListViewItem.ListViewSubItem In itm.SubItems Select fncCSV(itmSub.Text)))
                 Next
             End Using
             gstrIniCSV_WRITE_PATHLast = strPath
